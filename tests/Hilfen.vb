@@ -1,0 +1,76 @@
+' Hilfen der Tests: ein eigener Programmordner, das Verarbeiten der Fensternachrichten und ein
+' Helfer, der die Meldungsfenster (MsgBox) beantwortet.
+Public MustInherit Class FensterTest
+    Implements IDisposable
+
+    Protected ReadOnly Ordner As String = IO.Path.Combine(IO.Path.GetTempPath(), "BT-Test-" & Guid.NewGuid().ToString("N"))
+    Protected ReadOnly Meldungen As New MeldungsAntworter()
+
+    Sub New()
+        IO.Directory.CreateDirectory(Ordner)
+        ' Der Run-Schlüssel, den jedes Windows-Profil hat, in Monos Registry
+        IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/run")
+    End Sub
+
+    ' Das Hauptfenster, wie das Programm es als Standardinstanz anlegt, mit dem Ordner des Tests
+    Protected Function HauptfensterLaden() As Battery
+        Dim Fenster As Battery = Global.Battery_Tool.My.MyProject.Forms.Battery
+        Fenster.Verzeichnis = Ordner
+        Fenster.Show()
+        Warten(Function() Fenster.Visible)
+        Return Fenster
+    End Function
+
+    Protected Shared Sub Warten(ByVal Bedingung As Func(Of Boolean), Optional ByVal Sekunden As Double = 5)
+        Dim Ende As Date = Now.AddSeconds(Sekunden)
+        Do Until Bedingung() OrElse Now > Ende
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Meldungen.Dispose()
+        With Global.Battery_Tool.My.MyProject.Forms
+            .Einstellungen = Nothing
+            .AboutBox = Nothing
+            .Battery = Nothing
+        End With
+        Application.DoEvents()
+        Try
+            IO.Directory.Delete(Ordner, True)
+        Catch
+        End Try
+    End Sub
+End Class
+
+' Beantwortet jedes Meldungsfenster mit der nächsten vorgegebenen Antwort (sonst OK) und merkt
+' sich seinen Titel und Text.
+Public Class MeldungsAntworter
+    Implements IDisposable
+
+    Public ReadOnly Antworten As New Queue(Of DialogResult)
+    Public ReadOnly Texte As New List(Of String)
+    Private WithEvents Uhr As New Timer With {.Interval = 50, .Enabled = True}
+
+    Public Sub Antworte(ByVal ParamArray Ergebnisse As DialogResult())
+        For Each Ergebnis As DialogResult In Ergebnisse
+            Antworten.Enqueue(Ergebnis)
+        Next
+    End Sub
+
+    Private Sub Uhr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Uhr.Tick
+        For Each Fenster As Form In Application.OpenForms
+            If Fenster.GetType().Name = "MessageBoxForm" AndAlso Fenster.Visible Then
+                Dim Text As Object = Fenster.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Fenster)
+                Texte.Add(Fenster.Text & ": " & CStr(Text))
+                Fenster.DialogResult = If(Antworten.Count > 0, Antworten.Dequeue(), DialogResult.OK)
+                Exit For
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Uhr.Dispose()
+    End Sub
+End Class
