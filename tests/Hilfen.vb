@@ -21,6 +21,28 @@ Public MustInherit Class FensterTest
         Return Fenster
     End Function
 
+    ' Der Akku des Stand-ins: ein eigener Power-Supply-Ordner des Tests
+    Protected Sub Akku(ByVal Ladung As Integer, ByVal Netzkabel As Integer)
+        Dim Akkuordner As String = IO.Path.Combine(Ordner, "power_supply")
+        IO.Directory.CreateDirectory(Akkuordner & "/BAT0")
+        IO.Directory.CreateDirectory(Akkuordner & "/AC")
+        IO.File.WriteAllText(Akkuordner & "/BAT0/type", "Battery")
+        IO.File.WriteAllText(Akkuordner & "/BAT0/capacity", Ladung.ToString())
+        IO.File.WriteAllText(Akkuordner & "/AC/type", "Mains")
+        IO.File.WriteAllText(Akkuordner & "/AC/online", Netzkabel.ToString())
+        Environment.SetEnvironmentVariable("POWER_SUPPLY_DIR", Akkuordner)
+    End Sub
+
+    ' Wartet auf den Sekundentakt (SysTimer1), der die Ladung anzeigt
+    Protected Shared Sub TaktAbwarten(ByVal Fenster As Battery, ByVal Ladung As Integer)
+        Warten(Function() Fenster.LBLBattStat.Text = "Batteriestatus: " & Ladung & " %")
+        Warten(Function() False, 1.1)
+    End Sub
+
+    Protected Shared Function Farbe(ByVal Symbol As Icon) As Color
+        Return Symbol.ToBitmap().GetPixel(8, 8)
+    End Function
+
     Protected Shared Sub Warten(ByVal Bedingung As Func(Of Boolean), Optional ByVal Sekunden As Double = 5)
         Dim Ende As Date = Now.AddSeconds(Sekunden)
         Do Until Bedingung() OrElse Now > Ende

@@ -35,7 +35,7 @@ Public Class StartTests
     Public Sub BeendenFragtNach()
         Dim Fenster As Battery = HauptfensterLaden()
         Meldungen.Antworte(DialogResult.No, DialogResult.Yes)
-        Fenster.BTNclose.PerformClick()
+        Fenster.BeendenToolStripMenuItem.PerformClick()
         Assert.True(Fenster.Visible)
         Assert.Equal("Battery-Tool beenden: Möchten Sie das Battery-Tool beenden ?", Meldungen.Texte.Single())
         Fenster.BTNclose.PerformClick()
