@@ -53,7 +53,7 @@ Public Class Battery
         LBLSpgver.Text = "bitte warten...."
 
         ' Sound default auswahl
-        If File.Exists(Verzeichnis & "\Alarm.wav") Then UserAlarm = True
+        If File.Exists(Verzeichnis & "\alarm.wav") Then UserAlarm = True
 
         ' ist Update auf sein Sound geladen und alle Einstellungen vorgenommen kann das Update.done gelöscht werden
         If File.Exists(Verzeichnis & "\Update.done") Then UpdateDone = True
@@ -513,7 +513,7 @@ Public Class Battery
             ' sobald der Alarm aktiv ist, oder Ton testen aktiviert ist abspielen
             Try
                 If UserAlarm = True Then
-                    mediasoundplayer.SoundLocation = Verzeichnis & "\Alarm.wav"
+                    mediasoundplayer.SoundLocation = Verzeichnis & "\alarm.wav"
                     TBsec.BackColor = Drawing.Color.OrangeRed
                     mediasoundplayer.Play()
                 Else

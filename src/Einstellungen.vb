@@ -17,9 +17,8 @@ Public Class Einstellungen
             ' Autostart is still False here, so unchecking raises no registry prompt.
             CBAutostart.Checked = False
         End If
-        ' Windows paths are case-insensitive, so "Alarm.wav" here and "alarm.wav" elsewhere name
-        ' the same file.
-        If System.IO.File.Exists(AktVerzeichnis + "\Alarm.wav") Then
+        ' The custom sound is "alarm.wav" everywhere, as file names may be case-sensitive.
+        If System.IO.File.Exists(AktVerzeichnis + "\alarm.wav") Then
             ' Browsing stays off while a custom sound exists, because import refuses to overwrite
             ' it.
             BTNordner.Enabled = False

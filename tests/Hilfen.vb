@@ -43,6 +43,19 @@ Public MustInherit Class FensterTest
         Return Symbol.ToBitmap().GetPixel(8, 8)
     End Function
 
+    ' Der Einstellungsdialog, geöffnet über den Knopf des Hauptfensters
+    Protected Function EinstellungenOeffnen(ByVal Fenster As Battery) As Einstellungen
+        IO.File.WriteAllText(IO.Path.Combine(Ordner, "Battery-Tool.exe"), "")
+        Fenster.BTNeinstellungen.PerformClick()
+        Dim Dialog As Einstellungen = Global.Battery_Tool.My.MyProject.Forms.Einstellungen
+        Warten(Function() Dialog.Visible)
+        Return Dialog
+    End Function
+
+    Protected Shared Sub Verlassen(ByVal Feld As Control)
+        GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Feld, {EventArgs.Empty})
+    End Sub
+
     Protected Shared Sub Warten(ByVal Bedingung As Func(Of Boolean), Optional ByVal Sekunden As Double = 5)
         Dim Ende As Date = Now.AddSeconds(Sekunden)
         Do Until Bedingung() OrElse Now > Ende
@@ -73,6 +86,7 @@ Public Class MeldungsAntworter
 
     Public ReadOnly Antworten As New Queue(Of DialogResult)
     Public ReadOnly Texte As New List(Of String)
+    Public ReadOnly Dateien As New Queue(Of String)
     Private WithEvents Uhr As New Timer With {.Interval = 50, .Enabled = True}
 
     Public Sub Antworte(ByVal ParamArray Ergebnisse As DialogResult())
@@ -87,6 +101,13 @@ Public Class MeldungsAntworter
                 Dim Text As Object = Fenster.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Fenster)
                 Texte.Add(Fenster.Text & ": " & CStr(Text))
                 Fenster.DialogResult = If(Antworten.Count > 0, Antworten.Dequeue(), DialogResult.OK)
+                Exit For
+            ElseIf Fenster.GetType().Name = "DialogForm" AndAlso Fenster.Visible AndAlso Dateien.Count > 0 Then
+                ' Dateiauswahl: den Dateinamen eintragen und öffnen
+                For Each Feld As ComboBox In Fenster.Controls.OfType(Of ComboBox)()
+                    If Feld.DropDownStyle = ComboBoxStyle.DropDown Then Feld.Text = Dateien.Dequeue()
+                Next
+                CType(Fenster.AcceptButton, Button).PerformClick()
                 Exit For
             End If
         Next
