@@ -1,0 +1,121 @@
+Imports System.Xml.Linq
+
+' Der Stand-in des Update-Servers auf einem freien Port; das Programm erreicht ihn über http_proxy.
+Public Class UpdateServerStart
+    Implements IDisposable
+
+    Public ReadOnly Ordner As String = IO.Path.Combine(IO.Path.GetTempPath(), "BT-Update-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly Server As Process
+
+    Sub New()
+        IO.Directory.CreateDirectory(Ordner)
+        Dim Suche As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        Suche.Start()
+        Dim Port As Integer = CType(Suche.LocalEndpoint, Net.IPEndPoint).Port
+        Suche.Stop()
+        Server = Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UpdateServer.exe") & """ " & Port & " """ & Ordner & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Server.StandardOutput.ReadLine()
+        Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & Port & "/")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Server.Kill()
+        IO.Directory.Delete(Ordner, True)
+    End Sub
+End Class
+
+Public Class UpdateTests
+    Inherits FensterTest
+    Implements IClassFixture(Of UpdateServerStart)
+
+    Private ReadOnly Angebot As String
+
+    Sub New(ByVal Server As UpdateServerStart)
+        Angebot = Server.Ordner
+        For Each Datei As String In IO.Directory.GetFiles(Angebot)
+            IO.File.Delete(Datei)
+        Next
+    End Sub
+
+    Private Sub Einstellungen(ByVal LastAutoUpdate As String)
+        IO.File.WriteAllText(IO.Path.Combine(Ordner, "BTSettings.xml"), "<Battery-Tool-Settings AutoUpdate=""True"" LastAutoUpdate=""" & LastAutoUpdate & """ />")
+    End Sub
+
+    Private Function GespeichertesDatum() As String
+        Return XDocument.Load(IO.Path.Combine(Ordner, "BTSettings.xml")).Root.Attribute("LastAutoUpdate").Value
+    End Function
+
+    <Fact>
+    Public Sub AutomatischePruefungNachDreissigTagen()
+        IO.File.WriteAllText(IO.Path.Combine(Angebot, "version.txt"), "V.1.0")
+        ' 29 Tage: keine Prüfung
+        Einstellungen(Date.Today.AddDays(-29).ToString("dd.MM.yyyy"))
+        HauptfensterLaden()
+        Assert.Equal(Date.Today.AddDays(-29).ToString("dd.MM.yyyy"), GespeichertesDatum())
+        Global.Battery_Tool.My.MyProject.Forms.Battery = Nothing
+        ' 30 Tage: Prüfung, aktuell, das heutige Datum wird gespeichert
+        Einstellungen(Date.Today.AddDays(-30).ToString("dd.MM.yyyy"))
+        HauptfensterLaden()
+        Assert.Equal(Date.Today.ToString("dd.MM.yyyy"), GespeichertesDatum())
+        Assert.False(IO.File.Exists(IO.Path.Combine(Ordner, "version.txt")))
+        Assert.Empty(Meldungen.Texte)
+    End Sub
+
+    <Fact>
+    Public Sub AchtstelligesDatumWirdUmgeschriebenUndGeprueft()
+        IO.File.WriteAllText(IO.Path.Combine(Angebot, "version.txt"), "V.1.1")
+        Einstellungen("20200101")
+        Meldungen.Antworte(DialogResult.No)
+        Dim Fenster As Battery = HauptfensterLaden()
+        Assert.Contains("Aktuelle Version: V.1.1", Meldungen.Texte.Single())
+        Assert.Equal("01.01.2020", Fenster.LastAutoUpdate)
+    End Sub
+
+    <Fact>
+    Public Sub UpdatesSuchenLaedtDieNeueVersion()
+        Dim Fenster As Battery = HauptfensterLaden()
+        ' aktuell
+        IO.File.WriteAllText(IO.Path.Combine(Angebot, "version.txt"), "V.1.0")
+        EinstellungenOeffnen(Fenster).BTNUpdateNow.PerformClick()
+        Warten(Function() Meldungen.Texte.Count = 1)
+        Assert.StartsWith("Keine Update verfügbar: Es ist kein Update für das Battery-Tool verfügbar!", Meldungen.Texte.Single())
+        ' neuer, mit Ja
+        IO.File.WriteAllText(IO.Path.Combine(Angebot, "version.txt"), "V.1.1")
+        IO.File.WriteAllBytes(IO.Path.Combine(Angebot, "Battery-Tool.exe"), New Byte(381000) {})
+        Global.Battery_Tool.My.MyProject.Forms.Einstellungen = Nothing
+        Meldungen.Antworte(DialogResult.Yes)
+        EinstellungenOeffnen(Fenster).BTNUpdateNow.PerformClick()
+        Warten(Function() Meldungen.Texte.Count = 3)
+        Assert.Contains("Aktuelle Version: V.1.1", Meldungen.Texte(1))
+        Assert.Equal(381001, New IO.FileInfo(IO.Path.Combine(Ordner, "Battery-Tool-update.exe")).Length)
+        Dim Batch As String() = IO.File.ReadAllLines(IO.Path.Combine(Ordner, "update.bat"))
+        Assert.Equal({"ren", "ren", "start", "del"}, Batch.Skip(3).Select(Function(Zeile) Zeile.Split(" "c)(0)).ToArray())
+        Assert.EndsWith("\Battery-Tool-update.exe Battery-Tool.exe", Batch(4))
+    End Sub
+
+    <Fact>
+    Public Sub UnvollstaendigerDownloadFragtNach()
+        IO.File.WriteAllText(IO.Path.Combine(Angebot, "version.txt"), "V.1")
+        Einstellungen("01.01.2020")
+        Meldungen.Antworte(DialogResult.Yes, DialogResult.Yes, DialogResult.Yes)
+        HauptfensterLaden()
+        Assert.Equal(3, Meldungen.Texte.Count)
+        Assert.All(Meldungen.Texte, Sub(Text) Assert.StartsWith("Fehler bei Update Download: Achtung, die Datei: \version.txt wurde nicht vollständig", Text))
+        Assert.Equal("01.01.2020", GespeichertesDatum())
+    End Sub
+
+    <Fact>
+    Public Sub NachDemUpdateErfolgOderFehler()
+        IO.File.WriteAllText(IO.Path.Combine(Ordner, "Update.done"), "")
+        HauptfensterLaden()
+        Assert.Equal("Battery-Tool: Update auf neue Version V.1.0 erfolgreich beendet", Meldungen.Texte.Single())
+        Assert.False(IO.File.Exists(IO.Path.Combine(Ordner, "Update.done")))
+        Global.Battery_Tool.My.MyProject.Forms.Battery = Nothing
+        ' die neue Version blieb liegen
+        IO.File.WriteAllText(IO.Path.Combine(Ordner, "Update.done"), "")
+        IO.File.WriteAllText(IO.Path.Combine(Ordner, "Battery-Tool-update.exe"), "")
+        HauptfensterLaden()
+        Assert.StartsWith("Battery-Tool: Achtung! Das letzte Update wurde leider nicht erfolgreich abgeschlossen!", Meldungen.Texte.Last())
+        Assert.False(IO.File.Exists(IO.Path.Combine(Ordner, "Battery-Tool-update.exe")))
+    End Sub
+End Class
