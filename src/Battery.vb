@@ -81,6 +81,8 @@ Public Class Battery
             ' Between MsgBox zum beenden des Programms
             If MsgBox("Möchten Sie das Battery-Tool beenden ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Battery-Tool beenden") = MsgBoxResult.No Then
                 e.Cancel = True
+            Else
+                NotifyTrayIcon.Visible = False
             End If
         Else
             ' beim Beenden das Tray-Icon ausblenden
