@@ -34,6 +34,8 @@ Public Class Battery
 
     Sub New()
         InitializeComponent()
+        ' Fenster-Handle gleich anlegen: so laufen die Timer-Ticks (SynchronizingObject = Me) auch während einer Meldung im Load im Fenster-Thread
+        CreateHandle()
     End Sub
 
     Private Sub batt_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -87,6 +87,8 @@ Public Class MeldungsAntworter
     Public ReadOnly Antworten As New Queue(Of DialogResult)
     Public ReadOnly Texte As New List(Of String)
     Public ReadOnly Dateien As New Queue(Of String)
+    ' Eine Meldung wird erst beantwortet, wenn dies zutrifft
+    Public Bereit As Func(Of Boolean) = Function() True
     Private WithEvents Uhr As New Timer With {.Interval = 50, .Enabled = True}
 
     Public Sub Antworte(ByVal ParamArray Ergebnisse As DialogResult())
@@ -97,7 +99,7 @@ Public Class MeldungsAntworter
 
     Private Sub Uhr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Uhr.Tick
         For Each Fenster As Form In Application.OpenForms
-            If Fenster.GetType().Name = "MessageBoxForm" AndAlso Fenster.Visible Then
+            If Fenster.GetType().Name = "MessageBoxForm" AndAlso Fenster.Visible AndAlso Bereit() Then
                 Dim Text As Object = Fenster.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Fenster)
                 Texte.Add(Fenster.Text & ": " & CStr(Text))
                 Fenster.DialogResult = If(Antworten.Count > 0, Antworten.Dequeue(), DialogResult.OK)

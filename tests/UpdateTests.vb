@@ -107,7 +107,12 @@ Public Class UpdateTests
     <Fact>
     Public Sub NachDemUpdateErfolgOderFehler()
         IO.File.WriteAllText(IO.Path.Combine(Ordner, "Update.done"), "")
+        ' die Meldung im Load bleibt über drei Sekundentakte offen; sie laufen im Fenster-Thread
+        Dim Takte As New List(Of Threading.Thread)
+        AddHandler Global.Battery_Tool.My.MyProject.Forms.Battery.SysTimer1.Elapsed, Sub() Takte.Add(Threading.Thread.CurrentThread)
+        Meldungen.Bereit = Function() Takte.Count >= 3
         HauptfensterLaden()
+        Assert.All(Takte, Sub(Takt) Assert.Same(Threading.Thread.CurrentThread, Takt))
         Assert.Equal("Battery-Tool: Update auf neue Version V.1.0 erfolgreich beendet", Meldungen.Texte.Single())
         Assert.False(IO.File.Exists(IO.Path.Combine(Ordner, "Update.done")))
         Global.Battery_Tool.My.MyProject.Forms.Battery = Nothing
