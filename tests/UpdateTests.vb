@@ -79,18 +79,21 @@ Public Class UpdateTests
         EinstellungenOeffnen(Fenster).BTNUpdateNow.PerformClick()
         Warten(Function() Meldungen.Texte.Count = 1)
         Assert.StartsWith("Keine Update verfügbar: Es ist kein Update für das Battery-Tool verfügbar!", Meldungen.Texte.Single())
-        ' neuer, mit Ja
+        ' neuer, mit Ja und Beenden: update.bat tauscht die Dateien, ausgeführt vom Stand-in für cmd
         IO.File.WriteAllText(IO.Path.Combine(Angebot, "version.txt"), "V.1.1")
         IO.File.WriteAllBytes(IO.Path.Combine(Angebot, "Battery-Tool.exe"), New Byte(381000) {})
+        Environment.SetEnvironmentVariable("COMSPEC", IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/cmd")))
         Global.Battery_Tool.My.MyProject.Forms.Einstellungen = Nothing
-        Meldungen.Antworte(DialogResult.Yes)
+        Meldungen.Antworte(DialogResult.Yes, DialogResult.Yes)
         EinstellungenOeffnen(Fenster).BTNUpdateNow.PerformClick()
         Warten(Function() Meldungen.Texte.Count = 3)
         Assert.Contains("Aktuelle Version: V.1.1", Meldungen.Texte(1))
-        Assert.Equal(381001, New IO.FileInfo(IO.Path.Combine(Ordner, "Battery-Tool-update.exe")).Length)
-        Dim Batch As String() = IO.File.ReadAllLines(IO.Path.Combine(Ordner, "update.bat"))
-        Assert.Equal({"ren", "ren", "start", "del"}, Batch.Skip(3).Select(Function(Zeile) Zeile.Split(" "c)(0)).ToArray())
-        Assert.EndsWith("\Battery-Tool-update.exe Battery-Tool.exe", Batch(4))
+        Assert.Equal("Battery-Tool beenden: Möchten Sie das Battery-Tool beenden ?", Meldungen.Texte(2))
+        Assert.False(Fenster.Visible)
+        Warten(Function() Not IO.File.Exists(IO.Path.Combine(Ordner, "update.bat")), 10)
+        Assert.False(IO.File.Exists(IO.Path.Combine(Ordner, "update.bat")))
+        Assert.Equal(0, New IO.FileInfo(IO.Path.Combine(Ordner, "Update.done")).Length)
+        Assert.Equal(381001, New IO.FileInfo(IO.Path.Combine(Ordner, "Battery-Tool.exe")).Length)
     End Sub
 
     <Fact>
