@@ -17,6 +17,7 @@ Public Class Battery
     Dim WebDateiname As String
     Dim Dateigroesse As Integer
     Dim UpdateNow As Boolean
+    Dim UpdateBeenden As Boolean
     Public AutoUpdate As Boolean
     Public LogDatei As Boolean = False
     Public LogProc As Boolean = False
@@ -79,7 +80,7 @@ Public Class Battery
 
     Private Sub Battery_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
-        If e.CloseReason = CloseReason.UserClosing Then
+        If e.CloseReason = CloseReason.UserClosing And Not UpdateBeenden Then
             ' Between MsgBox zum beenden des Programms
             If MsgBox("Möchten Sie das Battery-Tool beenden ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Battery-Tool beenden") = MsgBoxResult.No Then
                 e.Cancel = True
@@ -234,7 +235,7 @@ Public Class Battery
                     If File.Exists(Verzeichnis & Dateiname) And Fehler = False Then
                         Version = My.Computer.FileSystem.ReadAllText(Verzeichnis & Dateiname)
                         'wenn Datei vorhanden dann version auslesen
-                        If Me.Version.Remove(0, 2) < Version.Remove(0, 2) Then
+                        If New System.Version(Me.Version.Remove(0, 2)) < New System.Version(Version.Remove(0, 2)) Then
                             If MsgBox("Achtung Ihre Version von Battery-Tool ist veraltet!" + VbCrLf + " " + VbCrLf + "Aktuelle Version: " + Version + VbCrLf + "Ihre Version: " + Me.Version + VbCrLf + " " + VbCrLf + "Möchten Sie jetzt Ihre Version updaten?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                                 Me.Hide()
                                 ' Update durchführen
@@ -360,6 +361,7 @@ Public Class Battery
 
             objWriter.Close()
             Shell(Pfad & VerzeichnisOhneLW & "\update.bat", AppWinStyle.MinimizedFocus)
+            UpdateBeenden = True
             Me.Close()
         Catch ex As Exception
             Fehler = True
@@ -449,7 +451,6 @@ Public Class Battery
         Batteriestatus = System.Windows.Forms.SystemInformation.PowerStatus.BatteryLifePercent * 100
         LBLBattStat.Text = "Batteriestatus: " + Batteriestatus + " %"
         LBLWanung.Text = "Warnung bei " & Prozent & " %"
-        LBLSpgver.Text = SpgVersorgung
 
         ' ist ein Netzkabel angschlossen??
         If System.Windows.Forms.SystemInformation.PowerStatus.PowerLineStatus = PowerLineStatus.Online Then
@@ -459,6 +460,7 @@ Public Class Battery
         Else
             SpgVersorgung = "Unbekannt"
         End If
+        LBLSpgver.Text = SpgVersorgung
 
         ' liegt der Batteriestatus auf oder unter der Warnschwelle und ist kein Netzkabel angeschlossen, wird der Alarm aktiviert und der Prozentfeld-Hintergrund orangerot
         If CInt(Batteriestatus) <= Prozent And Not System.Windows.Forms.SystemInformation.PowerStatus.PowerLineStatus = PowerLineStatus.Online Then
@@ -489,7 +491,7 @@ Public Class Battery
 
         ' wenn die Maus über dem Tray-Icon steht Batteriestatus-Infos aktualisieren
         NotifyTrayIcon.Text = "Battery-Tool - Batteriestatus: " + Batteriestatus + " %"
-        ProgressBar1.Value = Batteriestatus
+        If Batteriestatus <= 100 Then ProgressBar1.Value = Batteriestatus
 
         ' die Prozentzahl vom Prozentschieber wird neu zugewiesen
         TrackBarprozent.Value = Prozent
@@ -505,7 +507,6 @@ Public Class Battery
             If AktualCounter >= 10 Then
                 LogDat()
             End If
-            AktualCounter += 1
         End If
 
     End Sub
@@ -546,8 +547,9 @@ Public Class Battery
     End Sub
 
     Private Sub XMLReader()
+        Dim xmlDoc As XmlReader = Nothing
         Try
-            Dim xmlDoc As XmlReader = New XmlTextReader(Verzeichnis & "\BTSettings.xml") With {.XmlResolver = Nothing}
+            xmlDoc = New XmlTextReader(Verzeichnis & "\BTSettings.xml") With {.XmlResolver = Nothing}
             With xmlDoc
                 Do While .Read
                     Select Case .NodeType
@@ -597,6 +599,7 @@ Public Class Battery
             ' Checkbox für das Tray-Icon entsprechend der Einstellung setzen
             CBTrayIcon.Checked = Not NoTrayIcon
         Catch
+            If xmlDoc IsNot Nothing Then xmlDoc.Close()
         End Try
     End Sub
 

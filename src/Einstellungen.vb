@@ -102,7 +102,7 @@ Public Class Einstellungen
             MsgBox("Achtung es wurde kein Alarmton gefunden!" + vbNewLine + AlarmTonDatei, MsgBoxStyle.Critical)
         End If
         BTNalarmtonimport.Enabled = False
-        TBAlarmTon.Text = "Benutzer Alarmton vorhanden"
+        If System.IO.File.Exists(AktVerzeichnis + "\alarm.wav") Then TBAlarmTon.Text = "Benutzer Alarmton vorhanden"
     End Sub
     Private Sub BTNsichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTNsichern.Click
         SetSetting()
@@ -154,7 +154,7 @@ Public Class Einstellungen
                     BatteryRegKey.Close()
                 Catch ex As Exception
                     MsgBox(ex.Message)
-                    BatteryRegKey.Close()
+                    If BatteryRegKey IsNot Nothing Then BatteryRegKey.Close()
                 End Try
                 ' The registry is read back instead of assuming SetValue worked; the message
                 ' depends on what is actually stored.
@@ -176,7 +176,7 @@ Public Class Einstellungen
                     BatteryRegKey.Close()
                 Catch ex As Exception
                     MsgBox(ex.Message)
-                    BatteryRegKey.Close()
+                    If BatteryRegKey IsNot Nothing Then BatteryRegKey.Close()
                 End Try
                 RegKeyauslesen()
                 If RegKey = Nothing Then
@@ -244,7 +244,7 @@ Public Class Einstellungen
             RegKey = CStr(BatteryRegKey.GetValue("Battery-Tool"))
             BatteryRegKey.Close()
         Catch
-            BatteryRegKey.Close()
+            If BatteryRegKey IsNot Nothing Then BatteryRegKey.Close()
             Autostart = False
             RegKey = Nothing
         End Try
@@ -346,7 +346,7 @@ Public Class Einstellungen
         End If
     End Sub
     Private Sub TBprozent_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBprozent.Leave
-        If Val(TBprozent.Text) < 4 Or Val(TBprozent.Text) > 100 Then
+        If Val(TBprozent.Text) < 5 Or Val(TBprozent.Text) > 100 Then
             TBprozent.Text = 12
         End If
     End Sub
@@ -357,8 +357,8 @@ Public Class Einstellungen
         End If
     End Sub
     Sub XMLReader()
+        Dim BTXMLDoku As System.Xml.XmlReader = Nothing
         Try
-            Dim BTXMLDoku As System.Xml.XmlReader
             ' With XmlResolver set to Nothing, no external resources referenced by the file are
             ' fetched. Only NoGUI and NoIcon are read here; the other values come from the main
             ' form's fields.
@@ -389,6 +389,7 @@ Public Class Einstellungen
             End With
             BTXMLDoku = Nothing
         Catch
+            If BTXMLDoku IsNot Nothing Then BTXMLDoku.Close()
         End Try
     End Sub
     Private Sub XMLWriter()

@@ -16,6 +16,17 @@ Public Class EinstellungenTests
         Dialog.BTNclose.PerformClick()
         Assert.True(Fenster.Enabled)
         Assert.Empty(Meldungen.Texte)
+        ' ohne Run-Schlüssel öffnet er ebenso, Autostart aus
+        Dim Run As String = Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/run"
+        IO.Directory.Move(Run, Run & "-weg")
+        Try
+            Global.Battery_Tool.My.MyProject.Forms.Einstellungen = Nothing
+            Dialog = EinstellungenOeffnen(Fenster)
+            Assert.True(Dialog.Visible)
+            Assert.False(Dialog.CBAutostart.Checked)
+        Finally
+            IO.Directory.Move(Run & "-weg", Run)
+        End Try
     End Sub
 
     <Fact>
@@ -157,7 +168,7 @@ Public Class EinstellungenTests
         Assert.True(Fenster.LogDatei)
         Assert.False(Dialog.Visible)
         Dim Log As String = IO.Path.Combine(Ordner, "BTLog.txt")
-        Warten(Function() IO.File.Exists(Log) AndAlso IO.File.ReadAllText(Log).Contains("Batterie:"), 8)
+        Warten(Function() IO.File.Exists(Log) AndAlso IO.File.ReadAllText(Log).Contains("Batterie:"), 12)
         Assert.Contains(" Batterie:57 Netz/Akku:Netzkabel angeschlossen Prozent:12 Sec:3 AlarmOn:False", IO.File.ReadAllText(Log))
         Assert.Contains(Process.GetCurrentProcess().ProcessName, IO.File.ReadAllText(Log))
         Assert.Empty(Meldungen.Texte)

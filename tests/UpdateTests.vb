@@ -58,6 +58,13 @@ Public Class UpdateTests
         HauptfensterLaden()
         Assert.Equal(Date.Today.ToString("dd.MM.yyyy"), GespeichertesDatum())
         Assert.False(IO.File.Exists(IO.Path.Combine(Ordner, "version.txt")))
+        ' V.1.9 ist älter als V.1.10: kein Update
+        Global.Battery_Tool.My.MyProject.Forms.Battery = Nothing
+        IO.File.WriteAllText(IO.Path.Combine(Angebot, "version.txt"), "V.1.9")
+        Einstellungen(Date.Today.AddDays(-30).ToString("dd.MM.yyyy"))
+        Global.Battery_Tool.My.MyProject.Forms.Battery.Version = "V.1.10"
+        HauptfensterLaden()
+        Assert.Equal(Date.Today.ToString("dd.MM.yyyy"), GespeichertesDatum())
         Assert.Empty(Meldungen.Texte)
     End Sub
 
@@ -79,17 +86,17 @@ Public Class UpdateTests
         EinstellungenOeffnen(Fenster).BTNUpdateNow.PerformClick()
         Warten(Function() Meldungen.Texte.Count = 1)
         Assert.StartsWith("Keine Update verfügbar: Es ist kein Update für das Battery-Tool verfügbar!", Meldungen.Texte.Single())
-        ' neuer, mit Ja und Beenden: update.bat tauscht die Dateien, ausgeführt vom Stand-in für cmd
+        ' neuer, mit Ja: das Programm beendet sich ohne Rückfrage, update.bat tauscht die Dateien, ausgeführt vom Stand-in für cmd
         IO.File.WriteAllText(IO.Path.Combine(Angebot, "version.txt"), "V.1.1")
         IO.File.WriteAllBytes(IO.Path.Combine(Angebot, "Battery-Tool.exe"), New Byte(381000) {})
         Environment.SetEnvironmentVariable("COMSPEC", IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/cmd")))
         Global.Battery_Tool.My.MyProject.Forms.Einstellungen = Nothing
-        Meldungen.Antworte(DialogResult.Yes, DialogResult.Yes)
+        Meldungen.Antworte(DialogResult.Yes)
         EinstellungenOeffnen(Fenster).BTNUpdateNow.PerformClick()
-        Warten(Function() Meldungen.Texte.Count = 3)
+        Warten(Function() Fenster.IsDisposed)
+        Assert.True(Fenster.IsDisposed)
+        Assert.Equal(2, Meldungen.Texte.Count)
         Assert.Contains("Aktuelle Version: V.1.1", Meldungen.Texte(1))
-        Assert.Equal("Battery-Tool beenden: Möchten Sie das Battery-Tool beenden ?", Meldungen.Texte(2))
-        Assert.False(Fenster.Visible)
         Warten(Function() Not IO.File.Exists(IO.Path.Combine(Ordner, "update.bat")), 10)
         Assert.False(IO.File.Exists(IO.Path.Combine(Ordner, "update.bat")))
         Assert.Equal(0, New IO.FileInfo(IO.Path.Combine(Ordner, "Update.done")).Length)
