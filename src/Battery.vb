@@ -559,11 +559,11 @@ Public Class Battery
                                     Try
                                         Select Case .Name
                                             Case "Prozent"
-                                                If .Value > 5 And .Value <= 100 Then
+                                                If .Value >= 5 And .Value <= 100 Then
                                                     Prozent = .Value
                                                 End If
                                             Case "WarnTonTime"
-                                                If .Value > 1 And .Value < 60 Then
+                                                If .Value >= 1 And .Value <= 60 Then
                                                     SysTimer3.Interval = .Value * 1000
                                                 End If
                                             Case "NoGUI"
@@ -571,15 +571,15 @@ Public Class Battery
                                             Case "NoIcon"
                                                 NoTrayIcon = .Value
                                             Case "IconBlau"
-                                                If .Value > 5 And .Value <= 100 Then
+                                                If .Value >= 5 And .Value <= 100 Then
                                                     IconBlauProzent = .Value
                                                 End If
                                             Case "IconGelb"
-                                                If .Value > 5 And .Value <= 100 Then
+                                                If .Value >= 5 And .Value <= 100 Then
                                                     IconGelbProzent = .Value
                                                 End If
                                             Case "IconRot"
-                                                If .Value > 5 And .Value <= 100 Then
+                                                If .Value >= 5 And .Value <= 100 Then
                                                     IconRotProzent = .Value
                                                 End If
                                             Case "AutoUpdate"

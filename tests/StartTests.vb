@@ -16,10 +16,10 @@ Public Class StartTests
 
     <Fact>
     Public Sub EinstellungenWerdenBeimLadenGelesen()
-        IO.File.WriteAllText(IO.Path.Combine(Ordner, "BTSettings.xml"), "<Battery-Tool-Settings Prozent=""30"" WarnTonTime=""10"" />")
+        IO.File.WriteAllText(IO.Path.Combine(Ordner, "BTSettings.xml"), "<Battery-Tool-Settings Prozent=""5"" WarnTonTime=""60"" />")
         Dim Fenster As Battery = HauptfensterLaden()
-        Assert.Equal("30", Fenster.TBprozent.Text)
-        Assert.Equal("10", Fenster.TBsec.Text)
+        Assert.Equal("5", Fenster.TBprozent.Text)
+        Assert.Equal("60", Fenster.TBsec.Text)
     End Sub
 
     <Fact>
