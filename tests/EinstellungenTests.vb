@@ -17,15 +17,14 @@ Public Class EinstellungenTests
         Assert.True(Fenster.Enabled)
         Assert.Empty(Meldungen.Texte)
         ' ohne Run-Schlüssel öffnet er ebenso, Autostart aus
-        Dim Run As String = Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/run"
-        IO.Directory.Move(Run, Run & "-weg")
+        IO.Directory.Move(RunSchluessel, RunSchluessel & "-weg")
         Try
             Global.Battery_Tool.My.MyProject.Forms.Einstellungen = Nothing
             Dialog = EinstellungenOeffnen(Fenster)
             Assert.True(Dialog.Visible)
             Assert.False(Dialog.CBAutostart.Checked)
         Finally
-            IO.Directory.Move(Run & "-weg", Run)
+            IO.Directory.Move(RunSchluessel & "-weg", RunSchluessel)
         End Try
     End Sub
 

@@ -5,11 +5,12 @@ Public MustInherit Class FensterTest
 
     Protected ReadOnly Ordner As String = IO.Path.Combine(IO.Path.GetTempPath(), "BT-Test-" & Guid.NewGuid().ToString("N"))
     Protected ReadOnly Meldungen As New MeldungsAntworter()
+    ' Der Ordner des Run-Schlüssels, den jedes Windows-Profil hat, in Monos Registry
+    Protected Shared ReadOnly RunSchluessel As String = Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/run"
 
     Sub New()
         IO.Directory.CreateDirectory(Ordner)
-        ' Der Run-Schlüssel, den jedes Windows-Profil hat, in Monos Registry
-        IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/run")
+        IO.Directory.CreateDirectory(RunSchluessel)
     End Sub
 
     ' Das Hauptfenster, wie das Programm es als Standardinstanz anlegt, mit dem Ordner des Tests
