@@ -26,7 +26,7 @@ Partial Class Battery
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Battery))
         Me.SysTimer1 = New System.Timers.Timer
         Me.LBLBattStat = New System.Windows.Forms.Label
-        Me.LBLWanung = New System.Windows.Forms.Label
+        Me.LBLWarnung = New System.Windows.Forms.Label
         Me.TBprozent = New System.Windows.Forms.TextBox
         Me.NotifyTrayIcon = New System.Windows.Forms.NotifyIcon(Me.components)
         Me.MenuStrip = New System.Windows.Forms.ContextMenuStrip(Me.components)
@@ -74,14 +74,14 @@ Partial Class Battery
         Me.LBLBattStat.TabIndex = 0
         Me.LBLBattStat.Text = "LBLBattStat"
         '
-        'LBLWanung
+        'LBLWarnung
         '
-        Me.LBLWanung.AutoSize = True
-        Me.LBLWanung.Location = New System.Drawing.Point(17, 43)
-        Me.LBLWanung.Name = "LBLWanung"
-        Me.LBLWanung.Size = New System.Drawing.Size(70, 13)
-        Me.LBLWanung.TabIndex = 1
-        Me.LBLWanung.Text = "LBLWarnung"
+        Me.LBLWarnung.AutoSize = True
+        Me.LBLWarnung.Location = New System.Drawing.Point(17, 43)
+        Me.LBLWarnung.Name = "LBLWarnung"
+        Me.LBLWarnung.Size = New System.Drawing.Size(70, 13)
+        Me.LBLWarnung.TabIndex = 1
+        Me.LBLWarnung.Text = "LBLWarnung"
         '
         'TBprozent
         '
@@ -304,7 +304,7 @@ Partial Class Battery
         Me.Controls.Add(Me.BTNeinstellungen)
         Me.Controls.Add(Me.TBprozent)
         Me.Controls.Add(Me.LBLBattStat)
-        Me.Controls.Add(Me.LBLWanung)
+        Me.Controls.Add(Me.LBLWarnung)
         Me.Controls.Add(Me.CBtestton)
         Me.Controls.Add(Me.BTNAusblenden)
         Me.Controls.Add(Me.BTNhelp)
@@ -327,7 +327,7 @@ Partial Class Battery
     End Sub
     Friend WithEvents SysTimer1 As System.Timers.Timer
     Friend WithEvents LBLBattStat As System.Windows.Forms.Label
-    Friend WithEvents LBLWanung As System.Windows.Forms.Label
+    Friend WithEvents LBLWarnung As System.Windows.Forms.Label
     Friend WithEvents TBprozent As System.Windows.Forms.TextBox
     Friend WithEvents NotifyTrayIcon As System.Windows.Forms.NotifyIcon
     Friend WithEvents MenuStrip As System.Windows.Forms.ContextMenuStrip

@@ -52,7 +52,7 @@ Public Class Battery
         CBTrayIcon.Checked = True
         NotifyTrayIcon.Visible = True
         LBLBattStat.Text = "Batteriestatus:    %"
-        LBLWanung.Text = "Warnung bei " & Prozent & " %"
+        LBLWarnung.Text = "Warnung bei " & Prozent & " %"
         LBLSpgver.Text = "bitte warten...."
 
         ' Sound default auswahl
@@ -450,7 +450,7 @@ Public Class Battery
         'Batterie Status Datum Zeit aufzeichnen und in entsprechendes Feld speichern
         Batteriestatus = System.Windows.Forms.SystemInformation.PowerStatus.BatteryLifePercent * 100
         LBLBattStat.Text = "Batteriestatus: " + Batteriestatus + " %"
-        LBLWanung.Text = "Warnung bei " & Prozent & " %"
+        LBLWarnung.Text = "Warnung bei " & Prozent & " %"
 
         ' ist ein Netzkabel angschlossen??
         If System.Windows.Forms.SystemInformation.PowerStatus.PowerLineStatus = PowerLineStatus.Online Then
