@@ -29,7 +29,7 @@ Partial Class Battery
         Me.LBLWarnung = New System.Windows.Forms.Label
         Me.TBprozent = New System.Windows.Forms.TextBox
         Me.NotifyTrayIcon = New System.Windows.Forms.NotifyIcon(Me.components)
-        Me.MenuStrip = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.FensterAnzeigenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.FensterAusblendenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.VersteckenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
@@ -54,7 +54,7 @@ Partial Class Battery
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator
         Me.TonAusToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         CType(Me.SysTimer1, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.MenuStrip.SuspendLayout()
+        Me.ContextMenuStrip1.SuspendLayout()
         CType(Me.SysTimer3, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.TrackBarprozent, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -93,16 +93,16 @@ Partial Class Battery
         '
         'NotifyTrayIcon
         '
-        Me.NotifyTrayIcon.ContextMenuStrip = Me.MenuStrip
+        Me.NotifyTrayIcon.ContextMenuStrip = Me.ContextMenuStrip1
         Me.NotifyTrayIcon.Icon = CType(resources.GetObject("NotifyTrayIcon.Icon"), System.Drawing.Icon)
         Me.NotifyTrayIcon.Text = "Battery-Tool"
         Me.NotifyTrayIcon.Visible = True
         '
-        'MenuStrip
+        'ContextMenuStrip1
         '
-        Me.MenuStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FensterAnzeigenToolStripMenuItem, Me.FensterAusblendenToolStripMenuItem, Me.VersteckenToolStripMenuItem, Me.ToolStripSeparator1, Me.TonAusToolStripMenuItem, Me.ToolStripSeparator2, Me.BeendenToolStripMenuItem})
-        Me.MenuStrip.Name = "ContextMenuStrip1"
-        Me.MenuStrip.Size = New System.Drawing.Size(179, 148)
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FensterAnzeigenToolStripMenuItem, Me.FensterAusblendenToolStripMenuItem, Me.VersteckenToolStripMenuItem, Me.ToolStripSeparator1, Me.TonAusToolStripMenuItem, Me.ToolStripSeparator2, Me.BeendenToolStripMenuItem})
+        Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
+        Me.ContextMenuStrip1.Size = New System.Drawing.Size(179, 148)
         '
         'FensterAnzeigenToolStripMenuItem
         '
@@ -318,7 +318,7 @@ Partial Class Battery
         Me.ShowInTaskbar = False
         Me.Text = "AppName"
         CType(Me.SysTimer1, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.MenuStrip.ResumeLayout(False)
+        Me.ContextMenuStrip1.ResumeLayout(False)
         CType(Me.SysTimer3, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.TrackBarprozent, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
@@ -330,7 +330,7 @@ Partial Class Battery
     Friend WithEvents LBLWarnung As System.Windows.Forms.Label
     Friend WithEvents TBprozent As System.Windows.Forms.TextBox
     Friend WithEvents NotifyTrayIcon As System.Windows.Forms.NotifyIcon
-    Friend WithEvents MenuStrip As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents LBLprozent As System.Windows.Forms.Label
     Friend WithEvents FensterAnzeigenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents BTNhelp As System.Windows.Forms.Button
