@@ -200,27 +200,22 @@ Public Class Battery
         Try
             ' wenn Autoupdate aktiviert ist und das Updatefile.done exestiert wird nicht ausgeführt
             If (AutoUpdate = True And UpdateDone = False) Or UpdateNow = True Then
-                Dim Diff As String
-                Dim SplitWert As String
+                Dim Diff As Long
                 Dim LastAutoUpdateSplit(2) As String
-                Dim CheckDateStamp As Date
-
-                CheckDateStamp = Date.Today
 
                 'das Datum der letzten Aktualisierung umformatieren
                 Try
                     If LastAutoUpdate.Length < 10 Then
-                        LastAutoUpdateSplit(0) = LastAutoUpdate.ToString.Remove(0, 6)
-                        SplitWert = LastAutoUpdate.ToString.Remove(0, 4)
-                        LastAutoUpdateSplit(1) = SplitWert.Remove(2, 2)
-                        LastAutoUpdateSplit(2) = LastAutoUpdate.ToString.Remove(4, 4)
+                        LastAutoUpdateSplit(0) = LastAutoUpdate.Remove(0, 6)
+                        LastAutoUpdateSplit(1) = LastAutoUpdate.Remove(0, 4).Remove(2, 2)
+                        LastAutoUpdateSplit(2) = LastAutoUpdate.Remove(4, 4)
                         LastAutoUpdate = LastAutoUpdateSplit(0) & "." & LastAutoUpdateSplit(1) & "." & LastAutoUpdateSplit(2)
                     End If
                 Catch
                     LastAutoUpdate = "01.01.1990"
                 End Try
 
-                Diff = DateDiff("d", CDate(LastAutoUpdate), CheckDateStamp)
+                Diff = DateDiff("d", CDate(LastAutoUpdate), Date.Today)
                 ' wenn seit dem Check 30 Tage oder älter dann Version prüfung
                 If Diff >= 30 Or UpdateNow = True Then
                     Dim Version As String
@@ -395,7 +390,6 @@ Public Class Battery
     Private Sub LogDat()
         Try
             ' Datei welche den Batteriestatus protokolliert
-            Dim DateiStamp As Date = Date.Today
             Dim OSVersion As String = My.Computer.Info.OSFullName & My.Computer.Info.OSVersion
             Dim prc As Process
 
