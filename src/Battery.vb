@@ -218,7 +218,7 @@ Public Class Battery
                 Diff = DateDiff("d", CDate(LastAutoUpdate), Date.Today)
                 ' wenn seit dem Check 30 Tage oder älter dann Version prüfung
                 If Diff >= 30 Or UpdateNow = True Then
-                    Dim Version As String
+                    Dim AktuelleVersion As String
 
                     Dateiname = "\version.txt"
                     WebDateiname = "/version.txt"
@@ -228,10 +228,10 @@ Public Class Battery
                     FBDateiDownloaden()
 
                     If File.Exists(Verzeichnis & Dateiname) And Fehler = False Then
-                        Version = My.Computer.FileSystem.ReadAllText(Verzeichnis & Dateiname)
+                        AktuelleVersion = My.Computer.FileSystem.ReadAllText(Verzeichnis & Dateiname)
                         'wenn Datei vorhanden dann version auslesen
-                        If New System.Version(Me.Version.Remove(0, 2)) < New System.Version(Version.Remove(0, 2)) Then
-                            If MsgBox("Achtung Ihre Version von Battery-Tool ist veraltet!" + VbCrLf + " " + VbCrLf + "Aktuelle Version: " + Version + VbCrLf + "Ihre Version: " + Me.Version + VbCrLf + " " + VbCrLf + "Möchten Sie jetzt Ihre Version updaten?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                        If New System.Version(Me.Version.Remove(0, 2)) < New System.Version(AktuelleVersion.Remove(0, 2)) Then
+                            If MsgBox("Achtung Ihre Version von Battery-Tool ist veraltet!" + VbCrLf + " " + VbCrLf + "Aktuelle Version: " + AktuelleVersion + VbCrLf + "Ihre Version: " + Me.Version + VbCrLf + " " + VbCrLf + "Möchten Sie jetzt Ihre Version updaten?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                                 Me.Hide()
                                 ' Update durchführen
                                 FBUpdateNow()
