@@ -72,7 +72,7 @@ Public Class Einstellungen
             .FilterIndex = 1
         End With
         If DlgOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            AlarmTonDatei = DlgOpen.FileName.ToString 'Text der DialogBox übergeben
+            AlarmTonDatei = DlgOpen.FileName 'Text der DialogBox übergeben
             ' Keeps only the last four characters, e.g. "C:\Sounds\Ton.WAV" gives ".WAV", which
             ' ToLower turns into ".wav".
             Dim Dateiendung As String = AlarmTonDatei.Remove(0, AlarmTonDatei.Length - 4)
