@@ -81,7 +81,7 @@ Public Class Battery
     Private Sub Battery_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         If e.CloseReason = CloseReason.UserClosing And Not UpdateBeenden Then
-            ' Between MsgBox zum beenden des Programms
+            ' MsgBox zum beenden des Programms
             If MsgBox("Möchten Sie das Battery-Tool beenden ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Battery-Tool beenden") = MsgBoxResult.No Then
                 e.Cancel = True
             Else
@@ -94,7 +94,7 @@ Public Class Battery
     End Sub
 
     Private Sub BTNAusblenden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTNAusblenden.Click
-        ' Between MsyBox zum ausblenden des Programms
+        ' MsgBox zum ausblenden des Programms
         If CBTrayIcon.Checked = False Then
             If MsgBox("Wird das Tray-Icon nicht angezeigt und das Tool ausgeblendet, kann das Battery-Tool nur noch über den Taskmanager beendet werden!", MsgBoxStyle.OkCancel + MsgBoxStyle.Information, "Warnung") = MsgBoxResult.Ok Then
                 Me.Hide() ' Programmfenster ausblenden und nur im Tray anzeigen; kann nur über den Taskmanager beendet werden
@@ -182,7 +182,7 @@ Public Class Battery
     End Sub
 
     Private Sub FensterAusblendenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FensterAusblendenToolStripMenuItem.Click
-        ' Between MsyBox zum ausblenden des Programms
+        ' MsgBox zum ausblenden des Programms
 
         If CBTrayIcon.Checked = False Then
             If MsgBox("Wird das Tray-Icon nicht angezeigt und das Tool ausgeblendet, kann das Battery-Tool nur noch über den Taskmanager beendet werden!", MsgBoxStyle.OkCancel + MsgBoxStyle.Information, "Warnung") = MsgBoxResult.Ok Then
@@ -316,7 +316,7 @@ Public Class Battery
             Dim Pfad As String
             Dim VerzeichnisOhneLW As String
 
-            ' Datei Vorbereitung für das Herunterladen der aktuellsten Expir
+            ' Datei Vorbereitung für das Herunterladen der aktuellsten Exe
             Dateiname = "\Battery-Tool-update.exe"
             WebDateiname = "/Battery-Tool.exe"
             Dateigroesse = 381000
